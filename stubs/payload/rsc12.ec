@@ -1,0 +1,1 @@
+Stand-in for rsc12.ec, an encoded resource file of the installed program. It holds no decoded content.
