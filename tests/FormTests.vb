@@ -8,6 +8,7 @@
 Public Class FormTests
 
     Private ReadOnly ProgramFiles As String = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
+    Private ReadOnly Link As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "SHARP Fiscal.lnk")
     Private ReadOnly Payload As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "payload")
 
     Private Shared Function NewForm() As SHARP_Fiscal_Setup.frmMain
@@ -56,6 +57,9 @@ Public Class FormTests
             End Sub
         timer.Start()
         CType(form.Controls(button), Button).PerformClick()
+        ' Takes up the quit message that Application.Exit leaves after an install, which would
+        ' otherwise end the next test's first dialog at once.
+        Application.DoEvents()
         timer.Dispose()
         Return shown
     End Function
@@ -133,5 +137,29 @@ Public Class FormTests
             Assert.StartsWith("SHARP Fiscal nicht installiert!", Assert.Single(shown))
         End Using
         Assert.False(Directory.Exists(blocker & "\sub"))
+    End Sub
+
+    <Fact>
+    Public Sub Install_Checked_LeavesDesktopShortcutToInstalledExe()
+        Dim folder = Path.Combine(NewFolder(), "new")
+        Using form = NewForm()
+            form.Controls("tbInstallFolder").Text = folder
+            Dim shown = Click(form, "btnInstall", DialogResult.OK, DialogResult.OK)
+            Assert.StartsWith("SHARP Fiscal erfolgreich installiert!" & vbNewLine & "Verknüpfung erfolgreich erstellt!", shown(1))
+        End Using
+        Dim shortcut = File.ReadAllLines(Link)
+        File.Delete(Link)
+        Assert.Contains("TargetPath=" & folder & "\SHARP Fiscal.exe", shortcut)
+        Assert.Contains("WorkingDirectory=" & folder, shortcut)
+    End Sub
+
+    <Fact>
+    Public Sub LeseShellLinkPath_ReadsBackShortcutTarget()
+        Using form = NewForm()
+            Dim folder = form.Controls("tbInstallFolder").Text
+            Assert.Equal(Path.GetDirectoryName(Link) & "\SHARP Fiscal.lnk", form.Create_Shortcut())
+            Assert.Equal(folder & "\SHARP Fiscal.exe ", form.LeseShellLinkPath(""))
+        End Using
+        File.Delete(Link)
     End Sub
 End Class
