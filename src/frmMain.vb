@@ -11,10 +11,9 @@ Public Class frmMain
         Dim selFolder As String = ""
         selFolder = DialogSelectFolder("Bitte Verzeichnis wählen...", "")
         If selFolder <> "" Then
-            tbInstallFolder.Text = selFolder
-            ' The probe takes its name from a fresh temp file, so it does not overwrite an
-            ' existing file in the chosen folder.
-            If Not CanWrite(selFolder & "\" & System.IO.Path.GetFileName(System.IO.Path.GetTempFileName())) Then
+            ' The probe takes a random file name, so it does not overwrite an existing file in the
+            ' chosen folder.
+            If Not CanWrite(selFolder & "\" & System.IO.Path.GetFileName(System.IO.Path.GetRandomFileName())) Then
                 MessageBox.Show("Programm hat keine Schreibrechte auf das gewählte Verzeichnis!" & vbNewLine _
                                 & vbNewLine & "Bitte anderes Verzeichnis wählen, oder Programm mit Admin-Rechte starten.", "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return
@@ -41,7 +40,7 @@ Public Class frmMain
             ' The default subfolder may not exist yet, so the probe goes into Program Files
             ' itself. Any other folder was already probed when it was picked.
             If tbInstallFolder.Text = My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\SHARP\SHARP Fiscal" Then
-                If Not CanWrite(My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\" & System.IO.Path.GetFileName(System.IO.Path.GetTempFileName())) Then
+                If Not CanWrite(My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\" & System.IO.Path.GetFileName(System.IO.Path.GetRandomFileName())) Then
                     MessageBox.Show("Programm hat keine Schreibrechte auf das gewählte Verzeichnis!" & vbNewLine _
                                     & vbNewLine & "Bitte anderes Verzeichnis wählen, oder Programm mit Admin-Rechte starten.", "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return
