@@ -13,7 +13,7 @@ Public Class frmMain
         If selFolder <> "" Then
             ' The probe takes a random file name, so it does not overwrite an existing file in the
             ' chosen folder.
-            If Not CanWrite(selFolder & "\" & System.IO.Path.GetFileName(System.IO.Path.GetRandomFileName())) Then
+            If Not CanWrite(selFolder & "\" & System.IO.Path.GetRandomFileName()) Then
                 MessageBox.Show("Programm hat keine Schreibrechte auf das gewählte Verzeichnis!" & vbNewLine _
                                 & vbNewLine & "Bitte anderes Verzeichnis wählen, oder Programm mit Admin-Rechte starten.", "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return
@@ -40,7 +40,7 @@ Public Class frmMain
             ' The default subfolder may not exist yet, so the probe goes into Program Files
             ' itself. Any other folder was already probed when it was picked.
             If tbInstallFolder.Text = My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\SHARP\SHARP Fiscal" Then
-                If Not CanWrite(My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\" & System.IO.Path.GetFileName(System.IO.Path.GetRandomFileName())) Then
+                If Not CanWrite(My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\" & System.IO.Path.GetRandomFileName()) Then
                     MessageBox.Show("Programm hat keine Schreibrechte auf das gewählte Verzeichnis!" & vbNewLine _
                                     & vbNewLine & "Bitte anderes Verzeichnis wählen, oder Programm mit Admin-Rechte starten.", "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return
