@@ -78,7 +78,6 @@ Public Class frmMain
         End If
 
 
-        Dim strFileLogDesktopLink As String = ""
         Dim count As Integer = 0
 
         ' There are 20 extractions and the bar is set to 0..19 after each one, so the last file
@@ -135,7 +134,7 @@ Public Class frmMain
             ' An error while creating the shortcut also ends in the catch below, after all files
             ' were written.
             If CheckBox1.Checked Then
-                strFileLogDesktopLink = Create_Shortcut()
+                Create_Shortcut()
                 MessageBox.Show("SHARP Fiscal erfolgreich installiert!" & vbNewLine & "Verknüpfung erfolgreich erstellt!" & vbNewLine & "Setup wird beendet.", "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 MessageBox.Show("SHARP Fiscal erfolgreich installiert!" & vbNewLine & "Setup wird beendet.", "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -204,9 +203,6 @@ Public Class frmMain
     ''' installed exe. Returns the path of the .lnk file.
     ''' </summary>
     Public Function Create_Shortcut() As String
-        Dim objShell As Object = CreateObject("WScript.Shell")
-
-
         Dim WSHShell As Object = CreateObject("WScript.Shell")
         Dim sDesktop As Object = WSHShell.SpecialFolders("Desktop")
 
@@ -226,16 +222,12 @@ Public Class frmMain
     ''' The space is there even when there are no arguments.
     ''' </summary>
     Public Function LeseShellLinkPath(ByVal sLink As String) As String
-        Dim objShell As Object = CreateObject("WScript.Shell")
-
-
         Dim WSHShell As Object = CreateObject("WScript.Shell")
         Dim sDesktop As Object = WSHShell.SpecialFolders("Desktop")
 
         Dim oShellLink As Object = WSHShell.CreateShortcut(sDesktop & "\SHARP Fiscal.lnk")
         Dim sPath As String = oShellLink.TargetPath
         Dim sArgument As String = oShellLink.Arguments
-        Dim iShow As Integer = oShellLink.WindowStyle
         Return sPath & " " & sArgument
     End Function
 
