@@ -67,7 +67,7 @@ Public Class frmMain
                 System.IO.Directory.CreateDirectory(tbInstallFolder.Text)
             End If
         Catch ex As Exception
-            MessageBox.Show("SHARP Fiscal nicht installiert!" & vbNewLine & ex.Message.ToString(), "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("SHARP Fiscal nicht installiert!" & vbNewLine & ex.Message, "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
         End Try
 
@@ -145,7 +145,7 @@ Public Class frmMain
             Application.Exit()
         Catch ex As Exception
 
-            MessageBox.Show("SHARP Fiscal nicht installiert!" & vbNewLine & ex.Message.ToString(), "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("SHARP Fiscal nicht installiert!" & vbNewLine & ex.Message, "SHARP Fiscal Setup", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
         ' Reached after success and after failure, so the bar is always reset.
@@ -192,7 +192,7 @@ Public Class frmMain
             Return True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message.ToString())
+            Throw New Exception(ex.Message)
         End Try
     End Function
 
@@ -212,7 +212,7 @@ Public Class frmMain
         ' In WSH, WindowStyle 1 opens the program in a normal window.
         oShellLink.WindowStyle = 1
         oShellLink.Save()
-        Return (sDesktop & "\SHARP Fiscal.lnk").ToString()
+        Return sDesktop & "\SHARP Fiscal.lnk"
 
     End Function
 
