@@ -173,14 +173,14 @@ Public Class frmMain
     ''' </summary>
     Public Function ExtractResourceToDisk(ByVal Resource As Byte(), ByVal FileToExtractTo As String) As Boolean
         Try
-            Using WriteaStream As New System.IO.MemoryStream(Resource)
+            Using ResourceStream As New System.IO.MemoryStream(Resource)
                 Using WriterStream As New System.IO.FileStream(FileToExtractTo, System.IO.FileMode.Create)
 
                     ' A VB array declared with upper bound n has n+1 elements, so a 100-byte
                     ' resource gives a 101-element buffer. ReadContents.Length - 1 therefore
                     ' writes exactly the 100 resource bytes.
-                    Dim ReadContents(CInt(WriteaStream.Length)) As Byte
-                    WriteaStream.Read(ReadContents, 0, CInt(WriteaStream.Length))
+                    Dim ReadContents(CInt(ResourceStream.Length)) As Byte
+                    ResourceStream.Read(ReadContents, 0, CInt(ResourceStream.Length))
                     WriterStream.Write(ReadContents, 0, ReadContents.Length - 1)
 
                     WriterStream.Flush()
